@@ -61,7 +61,7 @@ Public Class CreadorPDF
             Dim subtitulo As Font = FontFactory.GetFont("Helvetica", 18)
             Dim generado As Font = FontFactory.GetFont("Helvetica-Oblique", 12)
             Dim pie As Font = FontFactory.GetFont("Helvetica", 8)
-            Dim link As Font = FontFactory.GetFont("Helvetica", 10, Font.UNDERLINE, New Color(0, 0, 255))
+            Dim link As Font = FontFactory.GetFont("Helvetica", 10, Font.UNDERLINE, New BaseColor(0, 0, 255))
 
 
             ' espacio

@@ -24,11 +24,33 @@ Public Class Form1
     New Integer() {6, 6, 2, 3}, New Integer() {9, 9, 3, 3}, New Integer() {12, 12, 4, 3}, _
     New Integer() {12, 12, 3, 4}, New Integer() {16, 16, 4, 4}}
 
-    Private sudoku As Sudoku
+    Private sudoku As FenlaZo_Sudoku
     ''' <summary>Lista que contendrá las casillas del sudoku actual en pantalla.</summary>
     Private textboxes As New ArrayList()
     ''' <summary>Creador de documentos Pdf con sudokus.</summary>
     Private _creadorPdf As New CreadorPDF
+    ''' <summary>Color del texto de las pistas.</summary>
+    Private Shared ColorPista As Color = Color.Blue
+    ''' <summary>Color del texto de los números que escribe el jugador.</summary>
+    Private Shared ColorNormal As Color = Color.Black
+    ''' <summary>Color de fondo de las regiones con algún error.</summary>
+    Private Shared ColorError As Color = Color.LightCoral
+#End Region
+#Region "Colores y calificación"
+    ''' <summary>Color de fondo de una región: alterna como un tablero de ajedrez, así que
+    ''' dos regiones vecinas nunca comparten color.</summary>
+    Private Function getColor(ByVal filaRegion As Integer, ByVal columnaRegion As Integer) As Color
+        If (filaRegion + columnaRegion) Mod 2 = 0 Then Return Color.White
+        Return Color.LightSteelBlue
+    End Function
+    ''' <summary>Califica la dificultad por los cambios que hizo el solucionador en cada casilla.</summary>
+    Private Function getDescripcionCalificación(ByVal cambios As Long) As String
+        Dim cambiosPorCasilla As Long = cambios \ sudoku.numeroCasillas
+        If cambiosPorCasilla < 40 Then Return "Fácil"
+        If cambiosPorCasilla < 100 Then Return "Normal"
+        If cambiosPorCasilla < 1000 Then Return "Difícil"
+        Return "Diabólico"
+    End Function
 #End Region
 #Region "Métodos de inicialización"
     ''' <summary>
@@ -50,7 +72,7 @@ Public Class Form1
         ComboBox1.SelectedIndex = 3
         ' anadeCasillas reads the sudoku's dimensions, so the sudoku has to exist before it runs.
         ' Index 3 is the 9x9 grid.
-        sudoku = New Sudoku(dimensiones(ComboBox1.SelectedIndex)(0), dimensiones(ComboBox1.SelectedIndex)(1), dimensiones(ComboBox1.SelectedIndex)(2), dimensiones(ComboBox1.SelectedIndex)(3))
+        sudoku = New FenlaZo_Sudoku(dimensiones(ComboBox1.SelectedIndex)(0), dimensiones(ComboBox1.SelectedIndex)(1), dimensiones(ComboBox1.SelectedIndex)(2), dimensiones(ComboBox1.SelectedIndex)(3))
         anadeCasillas()
     End Sub
 #End Region
@@ -60,8 +82,8 @@ Public Class Form1
     Private Sub anadeCasillas()
         Const tamanoTotal As Integer = 576
 
-        Dim casillaTemp As Casilla
-        Dim spinnerTemp As TextBox
+        Dim casillaTemp As FenlaZo_Casilla
+        Dim spinnerTemp As FenlaZo_TextBox
         Dim fila, columna, alto, numCifrasAlto As Integer
 
         ' Cells are sized to fill a fixed 576-pixel square: 64 px for 9x9, 48 for 12x12 and 36 for
@@ -82,7 +104,7 @@ Public Class Form1
         For fila = 0 To sudoku.numeroFilas - 1
             For columna = 0 To sudoku.numeroColumnas - 1
                 casillaTemp = sudoku(fila, columna)
-                spinnerTemp = New TextBox(alto, numCifrasAlto, casillaTemp)
+                spinnerTemp = New FenlaZo_TextBox(alto, numCifrasAlto, casillaTemp)
                 If casillaTemp.EsPista() Then
                     spinnerTemp.EsEditable = False
                     spinnerTemp.ForeColor = ColorPista
@@ -104,7 +126,7 @@ Public Class Form1
     ''' <remarks>A esta función se llamará después de cambiar
     ''' el valor de cualquier casilla.</remarks>
     Private Sub refrescaCasillas()
-        Dim casilla As TextBox
+        Dim casilla As FenlaZo_TextBox
         For Each casilla In textboxes
             casilla.refresca()
         Next
@@ -173,7 +195,7 @@ Public Class Form1
             End If
             ' The new puzzle is built in a local and replaces the current one only if generaPuzzle
             ' succeeds, so a failure leaves the board untouched.
-            Dim s As New Sudoku(dimensiones(ComboBox1.SelectedIndex())(0), dimensiones(ComboBox1.SelectedIndex())(1), dimensiones(ComboBox1.SelectedIndex())(2), dimensiones(ComboBox1.SelectedIndex())(3))
+            Dim s As New FenlaZo_Sudoku(dimensiones(ComboBox1.SelectedIndex())(0), dimensiones(ComboBox1.SelectedIndex())(1), dimensiones(ComboBox1.SelectedIndex())(2), dimensiones(ComboBox1.SelectedIndex())(3))
             ' The slider value is the number of clues requested.
             Dim size As Integer = TrackBar1.Value()
             Dim temp As Boolean = s.generaPuzzle(size)
@@ -215,13 +237,13 @@ Public Class Form1
         End Try
     End Sub
     Private Sub establecePistas()
-        Dim tempTextbox As TextBox
+        Dim tempTextbox As FenlaZo_TextBox
         Dim contador, fila, columna As Integer
         ' This local shadows the hayPistas function inside this method. It stays True only when no
         ' filled textbox already has the clue color.
         Dim hayPistas As Boolean = True
 
-        For Each aux As TextBox In textboxes
+        For Each aux As FenlaZo_TextBox In textboxes
             If Not aux.Text() = "" And aux.ForeColor().Equals(ColorPista) Then
                 hayPistas = False
                 Exit For
@@ -230,7 +252,7 @@ Public Class Form1
 
         ' When there are no clue-colored entries, every filled textbox becomes a clue.
         If hayPistas Then
-            For Each aux As TextBox In textboxes
+            For Each aux As FenlaZo_TextBox In textboxes
                 If Not aux.Text() = "" Then aux.ForeColor = ColorPista
             Next
         End If
@@ -262,7 +284,7 @@ Public Class Form1
         CheckBox1.Checked = False
     End Sub
     Private Sub coloreaTextboxesVacios(ByVal color As Color)
-        For Each aux As TextBox In textboxes
+        For Each aux As FenlaZo_TextBox In textboxes
             If aux.Text().Equals("") Then aux.ForeColor = color
         Next
     End Sub
@@ -287,7 +309,7 @@ Public Class Form1
     ''' <summary>Vacía las casillas del panel, dejándolo totalmente en blanco.</summary>
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Try
-            sudoku = New Sudoku(dimensiones(ComboBox1.SelectedIndex())(0), dimensiones(ComboBox1.SelectedIndex())(1), dimensiones(ComboBox1.SelectedIndex())(2), dimensiones(ComboBox1.SelectedIndex())(3))
+            sudoku = New FenlaZo_Sudoku(dimensiones(ComboBox1.SelectedIndex())(0), dimensiones(ComboBox1.SelectedIndex())(1), dimensiones(ComboBox1.SelectedIndex())(2), dimensiones(ComboBox1.SelectedIndex())(3))
             limpiaPanelSoluciones()
             anadeCasillas()
             ' In clue mode the whole empty board takes the clue color, matching what
@@ -308,7 +330,7 @@ Public Class Form1
     Private Sub fijarPistas()
         ' A filled clue-colored textbox is locked and every other one is unlocked, so this also
         ' undoes earlier locks.
-        For Each aux As TextBox In textboxes
+        For Each aux As FenlaZo_TextBox In textboxes
             If Not aux.Text() = "" And aux.ForeColor().Equals(ColorPista) Then
                 aux.EsEditable = False
             Else
@@ -319,7 +341,7 @@ Public Class Form1
     ''' <summary>Comprueba si hay pistas en el panel de juego; no se fía del parámetro
     ''' EsPista de las casillas porque se puede cambiar libremente.</summary>
     Private Function hayPistas() As Boolean
-        For Each aux As TextBox In textboxes
+        For Each aux As FenlaZo_TextBox In textboxes
             If Not aux.Text() = "" And aux.ForeColor.Equals(ColorPista) Then
                 Return True
             End If
@@ -327,7 +349,7 @@ Public Class Form1
         Return False
     End Function
     Private Sub habilitarTextboxes()
-        For Each temp As TextBox In textboxes
+        For Each temp As FenlaZo_TextBox In textboxes
             temp.EsEditable = True
         Next
     End Sub
@@ -379,7 +401,7 @@ Public Class Form1
             MsgBox(exc.Message, MsgBoxStyle.Exclamation, "FenlaZo - Excepción capturada")
         End Try
     End Sub
-    Private Sub trataEvaluacion(ByVal evaluacion As Evaluacion)
+    Private Sub trataEvaluacion(ByVal evaluacion As FenlaZo_Evaluacion)
         ' Nothing means the puzzle does not have a single solution.
         If evaluacion Is Nothing Then
             MsgBox("El problema no es de solución única y no se puede evaluar.", MsgBoxStyle.Exclamation, "FenlaZo - Evaluación")
@@ -406,7 +428,7 @@ Public Class Form1
                     ' column 6, which is index 6 + 9 * 3 = 33.
                     indiceTextbox = columnaTextbox + sudoku.numeroColumnas * filaTextbox
 
-                    CType(textboxes(indiceTextbox), TextBox).BackColor = ColorError
+                    CType(textboxes(indiceTextbox), FenlaZo_TextBox).BackColor = ColorError
                 Next
             Next
         Next
@@ -424,7 +446,7 @@ Public Class Form1
     End Sub
     Private Function numeroTextboxesVacios() As Integer
         Dim vacios As Integer = 0
-        For Each aux As TextBox In textboxes
+        For Each aux As FenlaZo_TextBox In textboxes
             If (aux.Text.Equals("")) Then
                 vacios += 1
             End If
@@ -439,7 +461,7 @@ Public Class Form1
                 filaRegion = filaTextbox \ sudoku.numeroFilasRegion
                 columnaRegion = columnaTextbox \ sudoku.numeroColumnasRegion
 
-                CType(textboxes(indiceTextbox), TextBox).BackColor = getColor(filaRegion, columnaRegion)
+                CType(textboxes(indiceTextbox), FenlaZo_TextBox).BackColor = getColor(filaRegion, columnaRegion)
 
                 indiceTextbox += 1
             Next
@@ -456,20 +478,20 @@ Public Class Form1
             If sudoku.EstaLleno() Then
                 MsgBox("No hay donde poner la pista.", MsgBoxStyle.Exclamation, "FenlaZo - Advertencia")
             Else
-                Dim tempCasilla As Casilla
+                Dim tempCasilla As FenlaZo_Casilla
                 Dim r As New Random()
 
                 Dim alAzar As Integer = r.Next(0, textboxes.Count)
-                While Not (CType(textboxes.Item(alAzar), TextBox).Text.Equals(""))
+                While Not (CType(textboxes.Item(alAzar), FenlaZo_TextBox).Text.Equals(""))
                     alAzar = r.Next(0, textboxes.Count)
                 End While
 
                 ' alAzar is a row-major cell index, the same order in which anadeCasillas filled
                 ' the list.
                 Dim valor As Integer = sudoku.getPista(alAzar)
-                CType(textboxes.Item(alAzar), TextBox).EsEditable = False
-                CType(textboxes(alAzar), TextBox).ForeColor = ColorPista
-                tempCasilla = CType(textboxes(alAzar), TextBox).Casilla
+                CType(textboxes.Item(alAzar), FenlaZo_TextBox).EsEditable = False
+                CType(textboxes(alAzar), FenlaZo_TextBox).ForeColor = ColorPista
+                tempCasilla = CType(textboxes(alAzar), FenlaZo_TextBox).Casilla
                 tempCasilla.Valor = valor
                 tempCasilla.EsPista = True
                 refrescaCasillas()

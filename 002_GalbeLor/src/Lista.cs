@@ -23,6 +23,102 @@ namespace GalbeLor
         
         private NodoBase[] solucion;
 
+        /// <summary>
+        /// Links the exact-cover table of matriz: one header a column, chained through raiz, and
+        /// one Nodo a true cell, appended at the bottom of its column and at the end of its row.
+        /// </summary>
+        public Lista(bool[][] matriz)
+        {
+            this.maximoSoluciones = 100;
+            this.matrizSoluciones = new ArrayList();
+            this.raiz = new NodoBase();
+            this.raiz.setDerecha(this.raiz);
+            this.raiz.setIzquierda(this.raiz);
+            this.columnas = new Columna[matriz[0].Length];
+            this.nodos = new Nodo[matriz.Length][];
+            this.solucion = new NodoBase[this.columnas.Length];
+
+            for (int j = 0; j < this.columnas.Length; j++)
+            {
+                Columna c = this.columnas[j] = new Columna();
+                c.setId(j);
+                c.setArriba(c);
+                c.setAbajo(c);
+                c.setDerecha(this.raiz);
+                c.setIzquierda(this.raiz.getIzquierda());
+                this.raiz.getIzquierda().setDerecha(c);
+                this.raiz.setIzquierda(c);
+            }
+
+            for (int i = 0; i < matriz.Length; i++)
+            {
+                this.nodos[i] = new Nodo[this.columnas.Length];
+                Nodo primero = null;
+                for (int j = 0; j < this.columnas.Length; j++)
+                {
+                    if (!matriz[i][j])
+                        continue;
+
+                    Nodo n = this.nodos[i][j] = new Nodo();
+                    Columna c = this.columnas[j];
+                    n.setColumna(c);
+                    n.setAbajo(c);
+                    n.setArriba(c.getArriba());
+                    c.getArriba().setAbajo(n);
+                    c.setArriba(n);
+                    c.setTamano(c.getTamano() + 1);
+
+                    if (primero == null)
+                        primero = n;
+                    n.setDerecha(primero);
+                    n.setIzquierda(primero.getIzquierda() ?? n);
+                    n.getIzquierda().setDerecha(n);
+                    primero.setIzquierda(n);
+                }
+            }
+        }
+
+        /// <summary>
+        /// Clears the counts and searches from the table as it stands, keeping at most
+        /// maximoSoluciones solutions.
+        /// </summary>
+        public virtual void soluciona()
+        {
+            this.cuentaSoluciones = 0;
+            this.cambios = 0;
+            this.matrizSoluciones.clear();
+            this.soluciona(0);
+        }
+
+        /// <summary>
+        /// Records the matrix row of each node in solucion[0..profundidad-1].
+        /// </summary>
+        private void trataSolucion(int profundidad)
+        {
+            int[] filas = new int[profundidad];
+            for (int p = 0; p < profundidad; p++)
+            {
+                int j = ((Nodo) this.solucion[p]).getColumna().getId();
+                while (this.nodos[filas[p]][j] != this.solucion[p])
+                    filas[p]++;
+            }
+            this.matrizSoluciones.add(filas);
+            this.cuentaSoluciones++;
+        }
+
+        public virtual int getNumeroSoluciones()
+        {
+            return this.cuentaSoluciones;
+        }
+
+        /// <summary>
+        /// The matrix rows of solution numeroSolucion, counted from 0.
+        /// </summary>
+        public virtual int[] getSolucion(int numeroSolucion)
+        {
+            return (int[]) this.matrizSoluciones.get(numeroSolucion);
+        }
+
         // Methods
         private void soluciona(int profundidad)
         {

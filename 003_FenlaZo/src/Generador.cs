@@ -68,6 +68,85 @@ namespace FenlaZo
 		private int[] filaPatron;
 		
 		/// <summary>
+		/// Copies the sizes and offsets as Solucionador does, builds the exact-cover table and links
+		/// it with inicializaTabla.
+		/// </summary>
+		public Generador(Sudoku sudoku)
+		{
+			this.depurar = false;
+			
+			numeroFilasSudoku = sudoku.getNumeroFilas();
+			numeroColumnasSudoku = sudoku.getNumeroColumnas();
+			numeroRegionesSudoku = sudoku.getNumeroRegiones();
+			numeroCasillasSudoku = sudoku.getNumeroCasillas();
+			numeroCasillasRegionSudoku = sudoku.getNumeroCasillasRegion();
+			numeroFilasRegionSudoku = sudoku.getNumeroFilasRegion();
+			numeroColumnasRegionSudoku = sudoku.getNumeroColumnasRegion();
+			
+			offsetColumnaSudoku = numeroCasillasRegionSudoku * numeroFilasSudoku;
+			offsetRegionSudoku = offsetColumnaSudoku + numeroCasillasRegionSudoku * numeroColumnasSudoku;
+			offsetCasillaSudoku = offsetRegionSudoku + numeroCasillasRegionSudoku * numeroRegionesSudoku;
+			
+			patron = Solucionador.creaPatron(numeroFilasSudoku, numeroColumnasSudoku, numeroFilasRegionSudoku,
+				numeroColumnasRegionSudoku, offsetColumnaSudoku, offsetRegionSudoku, offsetCasillaSudoku);
+			matriz = Solucionador.creaMatriz(patron, offsetCasillaSudoku + numeroCasillasSudoku);
+			nodos = new Nodo[matriz.Length][];
+			for (int i = 0; i < nodos.Length; i++)
+				nodos[i] = new Nodo[matriz[i].Length];
+			columnas = new Columna[matriz[0].Length];
+			raiz = new NodoBase();
+			
+			problemaTemp = new NodoBase[numeroCasillasSudoku];
+			problema = new int[numeroFilasSudoku][];
+			problemaMaster = new int[numeroFilasSudoku][];
+			for (int i = 0; i < numeroFilasSudoku; i++)
+			{
+				problema[i] = new int[numeroColumnasSudoku];
+				problemaMaster[i] = new int[numeroColumnasSudoku];
+			}
+			frecuenciaAleatorias = numeroCasillasRegionSudoku;
+			
+			this.inicializaTabla();
+		}
+		
+		/// <summary>
+		/// Makes a full grid, then blanks it until a try leaves exactly numeroPistas clues with one
+		/// solution; each failed try is refilled for the next.
+		/// </summary>
+		public virtual Problema genera()
+		{
+			long t1 = (new java.util.Date()).getTime();
+			this.inventaSolucion();
+			while (!this.generaProblema())
+				this.restauraProblema();
+			
+			int[][] copia = new int[problema.Length][];
+			for (int i = 0; i < problema.Length; i++)
+				copia[i] = (int[]) problema[i].Clone();
+			long t2 = (new java.util.Date()).getTime();
+			this.depura("Problema generado en " + (t2 - t1).ToString() + " ms.");
+			return new Problema(copia, t2 - t1, cambios);
+		}
+		
+		/// <summary>
+		/// Reads each row held in problemaTemp back into its placement (row i of the matrix puts
+		/// (i % n) + 1 in cell i / n) and writes the full grid into problema and problemaMaster.
+		/// </summary>
+		private void  trataSolucion()
+		{
+			int n = numeroCasillasRegionSudoku;
+			foreach (NodoBase nodo in problemaTemp)
+			{
+				int i = 0, j = ((Nodo) nodo).getColumna().getId();
+				while (nodos[i][j] != nodo)
+					i++;
+				problema[i / n / numeroColumnasSudoku][i / n % numeroColumnasSudoku] = i % n + 1;
+				problemaMaster[i / n / numeroColumnasSudoku][i / n % numeroColumnasSudoku] = i % n + 1;
+			}
+			solucionConseguida = true;
+		}
+		
+		/// <summary>
 		/// Links every true cell of matriz into a toroidal grid: each node points to its row
 		/// neighbours and to the nodes above and below in its column, and a column's top and bottom
 		/// wrap to its Columna header. Headers are then chained left and right through raiz, and

@@ -67,6 +67,109 @@ namespace FenlaZo
 			this.depura("Instancia de Solucionador creada en " + (t2 - t1).ToString() + " ms.");
 		}
 		
+		/// <summary>
+		/// Builds patron and, from it, the exact-cover matrix and the Lista over it.
+		/// </summary>
+		private void  inicializaLista()
+		{
+			patron = creaPatron(numeroFilasSudoku, numeroColumnasSudoku, numeroFilasRegionSudoku, numeroColumnasRegionSudoku,
+				offsetColumnaSudoku, offsetRegionSudoku, offsetCasillaSudoku);
+			lista = new Lista(creaMatriz(patron, offsetCasillaSudoku + numeroCasillasSudoku));
+		}
+		
+		/// <summary>
+		/// patron[fila][columna][valor-1] holds the four constraint columns of placing valor at
+		/// (fila, columna): its row, column, region and cell.
+		/// </summary>
+		internal static int[][][][] creaPatron(int filas, int columnas, int filasRegion, int columnasRegion,
+			int offsetColumna, int offsetRegion, int offsetCasilla)
+		{
+			int n = filasRegion * columnasRegion;
+			int[][][][] patron = new int[filas][][][];
+			for (int fila = 0; fila < patron.Length; fila++)
+			{
+				patron[fila] = new int[columnas][][];
+				for (int columna = 0; columna < patron[fila].Length; columna++)
+				{
+					int region = (fila / filasRegion) * (columnas / columnasRegion) + columna / columnasRegion;
+					patron[fila][columna] = new int[n][];
+					for (int valor = 0; valor < n; valor++)
+						patron[fila][columna][valor] = new int[] {fila * n + valor, offsetColumna + columna * n + valor,
+							offsetRegion + region * n + valor, offsetCasilla + fila * columnas + columna};
+				}
+			}
+			return patron;
+		}
+		
+		/// <summary>
+		/// One row a placement, in the order of patron, so that row r places (r % n) + 1 at cell
+		/// r / n; one column a constraint.
+		/// </summary>
+		internal static bool[][] creaMatriz(int[][][][] patron, int numeroColumnasMatriz)
+		{
+			bool[][] matriz = new bool[patron.Length * patron[0].Length * patron[0][0].Length][];
+			int r = 0;
+			foreach (int[][][] fila in patron)
+				foreach (int[][] casilla in fila)
+					foreach (int[] colocacion in casilla)
+					{
+						matriz[r] = new bool[numeroColumnasMatriz];
+						foreach (int k in colocacion)
+							matriz[r][k] = true;
+						r++;
+					}
+			return matriz;
+		}
+		
+		/// <summary>
+		/// Covers the columns of every given, searches, and uncovers them in exact reverse order,
+		/// which leaves the list as it was. Each grid is the whole board, givens included.
+		/// </summary>
+		public virtual Solucion resuelveProblema(int[][] problema)
+		{
+			long t1 = (new java.util.Date()).getTime();
+			int i, j, k, s, n = numeroCasillasRegionSudoku;
+			
+			// Two givens that share a constraint column clash: the problem has no solution, and
+			// covering that column twice would break the links.
+			bool[] cubiertas = new bool[offsetCasillaSudoku + numeroCasillasSudoku];
+			for (i = 0; i < problema.Length; i++)
+				for (j = 0; j < problema[i].Length; j++)
+					if (problema[i][j] > 0)
+						foreach (int c in patron[i][j][problema[i][j] - 1])
+						{
+							if (cubiertas[c])
+								return new Solucion(new int[0][][], (new java.util.Date()).getTime() - t1, 0);
+							cubiertas[c] = true;
+						}
+			
+			for (i = 0; i < problema.Length; i++)
+				for (j = 0; j < problema[i].Length; j++)
+					if (problema[i][j] > 0)
+						for (k = 0; k < 4; k++)
+							lista.quitaColumna(patron[i][j][problema[i][j] - 1][k]);
+			
+			lista.soluciona();
+			
+			for (i = problema.Length - 1; i >= 0; i--)
+				for (j = problema[i].Length - 1; j >= 0; j--)
+					if (problema[i][j] > 0)
+						for (k = 3; k >= 0; k--)
+							lista.restauraColumna(patron[i][j][problema[i][j] - 1][k]);
+			
+			int[][][] soluciones = new int[lista.getNumeroSoluciones()][][];
+			for (s = 0; s < soluciones.Length; s++)
+			{
+				soluciones[s] = new int[problema.Length][];
+				for (i = 0; i < problema.Length; i++)
+					soluciones[s][i] = (int[]) problema[i].Clone();
+				foreach (int r in lista.getSolucion(s))
+					soluciones[s][r / n / numeroColumnasSudoku][r / n % numeroColumnasSudoku] = r % n + 1;
+			}
+			
+			return new Solucion(soluciones, (new java.util.Date()).getTime() - t1, lista.getCambios());
+		}
+		
 		private void  depura(System.String mensaje)
 		{
 			if (this.depurar)

@@ -15,7 +15,8 @@ namespace FenlaZo
 		public const int NUEVE_X_NUEVE = 2;
 		public const int DOCE_X_DOCE = 3;
 		public const int DIECISEIS_X_DIECISEIS = 4;
-		public static readonly int[][] TABLA_RANGOS;
+		// The minimum of each size is one that Generador reaches in seconds.
+		public static readonly int[][] TABLA_RANGOS = {new int[] {4, 12}, new int[] {10, 28}, new int[] {24, 60}, new int[] {48, 110}, new int[] {100, 200}};
 		
 		private Generador generador;
 		
