@@ -538,6 +538,8 @@ Public Class Form1
         Label9.Text = Sudoku.getRangoPistasPorDimension(indice)(1) & " pistas"
         TrackBar1.Minimum = Sudoku.getRangoPistasPorDimension(indice)(0)
         TrackBar1.Maximum = Sudoku.getRangoPistasPorDimension(indice)(1)
+        ' Mono's TrackBar keeps its value when the range moves; .NET brings it inside the range.
+        TrackBar1.Value = Math.Min(Math.Max(TrackBar1.Value, TrackBar1.Minimum), TrackBar1.Maximum)
     End Sub
 #End Region
 End Class

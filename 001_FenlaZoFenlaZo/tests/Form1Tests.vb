@@ -24,6 +24,16 @@ Public Class Form1Tests
     If tecla = Chr(8) Then caja.Text = caja.Text.Substring(0, caja.Text.Length - 1) Else caja.Text &= tecla
   End Sub
 
+  ''' <summary>The labels and the slider show the clue range of that size.</summary>
+  Private Shared Sub muestraRango(ByVal form As Form1, ByVal dimension As Integer)
+    Dim rango As Integer() = Sudoku.getRangoPistasPorDimension(dimension)
+    Assert.Equal(rango(0) & " pistas", form.Label2.Text)
+    Assert.Equal(rango(1) & " pistas", form.Label9.Text)
+    Assert.Equal(rango(0), form.TrackBar1.Minimum)
+    Assert.Equal(rango(1), form.TrackBar1.Maximum)
+    Assert.InRange(form.TrackBar1.Value, rango(0), rango(1))
+  End Sub
+
   Private Shared Function abre() As Form1
     Dim form As New Form1()
     form.Show()
@@ -34,13 +44,9 @@ Public Class Form1Tests
   <Fact>
   Public Sub Arranca_con_una_rejilla_de_9x9_vacia()
     Using form As Form1 = abre()
-      Dim rango As Integer() = Sudoku.getRangoPistasPorDimension(Sudoku.NUEVE_X_NUEVE)
       Assert.Equal("FenlaZo v1.0", form.Text)
       Assert.Equal("Sudoku de 9x9 y regiones de 3x3", form.ComboBox1.Text)
-      Assert.Equal(rango(0) & " pistas", form.Label2.Text)
-      Assert.Equal(rango(1) & " pistas", form.Label9.Text)
-      Assert.Equal(rango(0), form.TrackBar1.Minimum)
-      Assert.Equal(rango(1), form.TrackBar1.Maximum)
+      muestraRango(form, Sudoku.NUEVE_X_NUEVE)
       Dim c As List(Of FenlaZo_TextBox) = cajas(form)
       Assert.Equal(81, c.Count)
       Assert.All(c, Sub(caja) Assert.Equal("", caja.Text))
@@ -55,11 +61,7 @@ Public Class Form1Tests
   Public Sub El_tamano_elegido_pone_su_rango_de_pistas()
     Using form As Form1 = abre()
       form.ComboBox1.SelectedIndex = 5
-      Dim rango As Integer() = Sudoku.getRangoPistasPorDimension(Sudoku.DOCE_X_DOCE)
-      Assert.Equal(rango(0) & " pistas", form.Label2.Text)
-      Assert.Equal(rango(1) & " pistas", form.Label9.Text)
-      Assert.Equal(rango(0), form.TrackBar1.Minimum)
-      Assert.Equal(rango(1), form.TrackBar1.Maximum)
+      muestraRango(form, Sudoku.DOCE_X_DOCE)
     End Using
   End Sub
 
