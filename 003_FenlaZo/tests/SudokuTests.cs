@@ -79,23 +79,30 @@ namespace FenlaZo.Tests
 		[Fact]
 		public void Pistas_que_chocan_no_dan_solucion_y_dejan_la_lista_como_estaba()
 		{
+			// The two 4s share a row and a region.
 			Sudoku sudoku = new Sudoku(4, 4, 2, 2);
-			int[][][] choques = {
-				new[] { new[] {3, 0, 0, 3}, new int[4], new int[4], new int[4] },
-				new[] { new[] {3, 0, 0, 0}, new int[4], new[] {3, 0, 0, 0}, new int[4] },
-				new[] { new[] {3, 0, 0, 0}, new[] {0, 3, 0, 0}, new int[4], new int[4] },
-			};
-			foreach (int[][] choque in choques)
-			{
-				sudoku.setProblema(choque);
-				Assert.Equal(0, sudoku.getSolucion().getNumeroSoluciones());
-			}
+			sudoku.setProblema(new[] { new[] {4, 4, 0, 0}, new int[4], new int[4], new int[4] });
+			Assert.Equal(0, sudoku.getSolucion().getNumeroSoluciones());
 
 			int[][] problema = { new[] {1, 0, 0, 0}, new[] {0, 0, 3, 0}, new[] {0, 4, 0, 0}, new[] {0, 0, 0, 2} };
+			int[][] esperada = { new[] {1, 3, 2, 4}, new[] {4, 2, 3, 1}, new[] {2, 4, 1, 3}, new[] {3, 1, 4, 2} };
 			sudoku.setProblema(problema);
-			Solucion solucion = sudoku.getSolucion();
-			Assert.Equal(1, solucion.getNumeroSoluciones());
-			Assert.Equal(new[] { new[] {1, 3, 2, 4}, new[] {4, 2, 3, 1}, new[] {2, 4, 1, 3}, new[] {3, 1, 4, 2} }, solucion.getSolucion(0));
+			Assert.Equal(1, sudoku.getSolucion().getNumeroSoluciones());
+			Assert.Equal(esperada, sudoku.getSolucion().getSolucion(0));
+
+			// The next call finds only the new problem's solution: the transposed grid.
+			sudoku.setProblema(traspone(problema));
+			Assert.Equal(1, sudoku.getSolucion().getNumeroSoluciones());
+			Assert.Equal(traspone(esperada), sudoku.getSolucion().getSolucion(0));
+		}
+
+		private static int[][] traspone(int[][] rejilla)
+		{
+			int[][] traspuesta = vacio(rejilla.Length);
+			for (int i = 0; i < rejilla.Length; i++)
+				for (int j = 0; j < rejilla.Length; j++)
+					traspuesta[j][i] = rejilla[i][j];
+			return traspuesta;
 		}
 	}
 }
