@@ -69,11 +69,6 @@ namespace java.util
 			return elementos[indice];
 		}
 
-		public virtual int size()
-		{
-			return elementos.Count;
-		}
-
 		public virtual void clear()
 		{
 			elementos.Clear();
