@@ -140,8 +140,8 @@ namespace FenlaZo
 				int i = 0, j = ((Nodo) nodo).getColumna().getId();
 				while (nodos[i][j] != nodo)
 					i++;
-				problema[i / n / numeroColumnasSudoku][i / n % numeroColumnasSudoku] = i % n + 1;
-				problemaMaster[i / n / numeroColumnasSudoku][i / n % numeroColumnasSudoku] = i % n + 1;
+				int fila = i / n / numeroColumnasSudoku, columna = i / n % numeroColumnasSudoku;
+				problema[fila][columna] = problemaMaster[fila][columna] = i % n + 1;
 			}
 			solucionConseguida = true;
 		}
