@@ -386,8 +386,8 @@ namespace FenlaZo
 		/// Blanks random filled cells one at a time. If a blank gives two solutions it is put back
 		/// from problemaMaster and the try is not counted. It returns true only when exactly
 		/// numeroPistas clues remain and the answer is unique. It gives up when the number of cells
-		/// put back equals the number of cells still filled, which means every clue has been tried
-		/// and rejected.
+		/// put back equals the number of cells blanked so far; cells are only put back near the
+		/// minimum, where most of the clues left can no longer go.
 		/// </summary>
 		private bool generaProblema()
 		{
@@ -418,7 +418,7 @@ namespace FenlaZo
 					i--;
 				}
 				
-				// If no removable cell is left, the loop stops and the caller receives false.
+				// Once the cells put back catch up with the blanks, the loop stops and the caller receives false.
 				if (casillasEncajadas == problemaTemp.Length - this.cuentaPistas)
 					break;
 			}
