@@ -40,11 +40,13 @@ Public Class CreadorPDF
         fileindex += 1
 
         'Creamos el documento
+        Dim flujo As FileStream = Nothing
         Try
             Dim documentoPdf As New Document
 
             ' asociamos el escritor
-            Dim writer As PdfWriter = PdfWriter.GetInstance(documentoPdf, New FileStream(nombreArchivo, FileMode.Create))
+            flujo = New FileStream(nombreArchivo, FileMode.Create)
+            Dim writer As PdfWriter = PdfWriter.GetInstance(documentoPdf, flujo)
 
             'especificamos los meta-datos
             documentoPdf.AddTitle("FenlaZo")
@@ -164,6 +166,9 @@ Public Class CreadorPDF
             ' "--" tells the caller no file was made; only DocumentException is caught here,
             ' others reach the caller.
             nombreArchivo = "--"
+        Finally
+            ' If the document fails before Close, the file is still open here: release it.
+            If flujo IsNot Nothing Then flujo.Dispose()
         End Try
 
         Return nombreArchivo

@@ -284,7 +284,7 @@ Public Class FenlaZo_Sudoku : Inherits Sudoku
       For fila = 0 To Me.numeroFilas - 1
         ReDim filas(Me.numeroColumnas - 1)
         problemaActual(fila) = filas
-        For columna = 0 To Me.numeroFilas - 1
+        For columna = 0 To Me.numeroColumnas - 1
           If Me.Casilla(fila, columna).EsPista Then
             problemaActual(fila)(columna) = Me.Casilla(fila, columna).Valor
             If todoCero Then todoCero = False

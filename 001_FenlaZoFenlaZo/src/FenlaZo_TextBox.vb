@@ -48,20 +48,24 @@ Public Class FenlaZo_TextBox : Inherits TextBox
     If Me._EsEditable = False Then
       e.Handled = True : Exit Sub
     End If
+    ' The text as the key leaves it: the selection goes, and a digit goes in at the caret.
+    Dim texto As String = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
     If Char.IsDigit(e.KeyChar) Then
       Try
-        ' The new value is the current text with the digit appended. If the cell rejects it,
-        ' such as 12 with a maximum of 9, the key is dropped.
-        Me._casilla.Valor = Integer.Parse(Me.Text & e.KeyChar)
+        ' If the box (MaxLength) or the cell rejects the new value, such as 12 with a maximum
+        ' of 9, the key is dropped.
+        texto = texto.Insert(Me.SelectionStart, e.KeyChar)
+        If texto.Length > Me.MaxLength Then e.Handled = True Else Me._casilla.Valor = Integer.Parse(texto)
       Catch ex As Exception
         e.Handled = True
       End Try
     ElseIf e.KeyChar = Chr(8) Then
-      'Se borra el número (retroceso):
-      If Me.Text.Length <= 1 Then
+      'Se borra la selección, o la cifra antes del cursor (retroceso):
+      If Me.SelectionLength = 0 AndAlso Me.SelectionStart > 0 Then texto = Me.Text.Remove(Me.SelectionStart - 1, 1)
+      If texto.Length = 0 Then
         Me._casilla.borrarValor()
       Else
-        Me._casilla.Valor = Integer.Parse(Me.Text.Substring(0, Me.Text.Length - 1))
+        Me._casilla.Valor = Integer.Parse(texto)
       End If
     Else
       ' Only digits and Backspace get through.

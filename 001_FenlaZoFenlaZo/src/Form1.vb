@@ -93,9 +93,10 @@ Public Class Form1
         If (sudoku.numeroFilas < 10) Then numCifrasAlto = 1 Else numCifrasAlto = 2
 
         SuspendLayout()
-        ' Primero quitamos de la lista, los objetos añadidos al form.
+        ' Primero quitamos de la lista, los objetos añadidos al form, y los liberamos.
         For Each spinnerTemp In textboxes
             Me.Controls.Remove(spinnerTemp)
+            spinnerTemp.Dispose()
         Next
         textboxes.Clear()
 

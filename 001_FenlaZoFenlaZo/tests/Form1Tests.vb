@@ -16,12 +16,22 @@ Public Class Form1Tests
     Return GetType(Form1).GetField(nombre, BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance).GetValue(form)
   End Function
 
-  ''' <summary>One key on a box: what the box lets through reaches its text, as in the window.</summary>
+  ''' <summary>
+  ''' One key on a box: what the box lets through reaches its text at the caret, as in the window.
+  ''' </summary>
   Private Shared Sub pulsa(ByVal caja As FenlaZo_TextBox, ByVal tecla As Char)
     Dim e As New KeyPressEventArgs(tecla)
     GetType(FenlaZo_TextBox).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(caja, New Object() {e})
-    If e.Handled Then Return
-    If tecla = Chr(8) Then caja.Text = caja.Text.Substring(0, caja.Text.Length - 1) Else caja.Text &= tecla
+    Dim cursor As Integer = caja.SelectionStart
+    Dim texto As String = caja.Text.Remove(cursor, caja.SelectionLength)
+    If tecla <> Chr(8) Then
+      texto = texto.Insert(cursor, tecla) : cursor += 1
+    ElseIf caja.SelectionLength = 0 AndAlso cursor > 0 Then
+      cursor -= 1 : texto = texto.Remove(cursor, 1)
+    End If
+    If e.Handled OrElse texto.Length > caja.MaxLength Then Return
+    caja.Text = texto
+    caja.SelectionStart = cursor
   End Sub
 
   ''' <summary>The labels and the slider show the clue range of that size.</summary>
@@ -90,7 +100,9 @@ Public Class Form1Tests
     Using form As Form1 = abre()
       form.ComboBox1.SelectedIndex = 0
       form.CheckBox1.Checked = True
+      Dim antes As List(Of FenlaZo_TextBox) = cajas(form)
       form.Button2.PerformClick()
+      Assert.All(antes, Sub(caja) Assert.True(caja.IsDisposed))
       Dim c As List(Of FenlaZo_TextBox) = cajas(form)
       Assert.Equal(16, c.Count)
       Assert.All(c, Sub(caja) Assert.Equal("", caja.Text))
@@ -109,6 +121,11 @@ Public Class Form1Tests
     Assert.Equal("7", caja.Text)
     pulsa(caja, Chr(8))
     Assert.Equal(0, casilla.Valor)
+    ' The box holds one digit, so the cell takes no second one.
+    pulsa(caja, "0"c)
+    pulsa(caja, "5"c)
+    Assert.Equal("0", caja.Text)
+    Assert.Equal(0, casilla.Valor)
     caja.EsEditable = False
     pulsa(caja, "5"c)
     Assert.Equal(0, casilla.Valor)
@@ -121,6 +138,19 @@ Public Class Form1Tests
     pulsa(cajaGrande, Chr(8))
     pulsa(cajaGrande, "7"c)
     Assert.Equal(1, grande.Valor)
+    ' A digit takes the place of the selection or goes in at the caret; Backspace takes the digit
+    ' before the caret.
+    cajaGrande.SelectAll()
+    pulsa(cajaGrande, "2"c)
+    Assert.Equal(2, grande.Valor)
+    cajaGrande.SelectionStart = 0
+    pulsa(cajaGrande, "1"c)
+    Assert.Equal("12", cajaGrande.Text)
+    Assert.Equal(12, grande.Valor)
+    cajaGrande.SelectionStart = 1
+    pulsa(cajaGrande, Chr(8))
+    Assert.Equal("2", cajaGrande.Text)
+    Assert.Equal(2, grande.Valor)
   End Sub
 
   <Fact>
