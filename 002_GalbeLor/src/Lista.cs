@@ -119,14 +119,11 @@ namespace GalbeLor
             return (int[]) this.matrizSoluciones.get(numeroSolucion);
         }
 
-        // Methods
         private void soluciona(int profundidad)
         {
-            Lista lista = this;
-
             if (this.raiz.getDerecha() == this.raiz) 
             {
-                lista.trataSolucion(profundidad);
+                this.trataSolucion(profundidad);
             }
             else
             {
@@ -137,32 +134,30 @@ namespace GalbeLor
                     return;
                 }
 
-                Columna c = lista.buscaColumna();
-
-                NodoBase columna = c;
-                lista.quitaColumna(c);
+                Columna c = this.buscaColumna();
+                this.quitaColumna(c);
 
                 // Each node below the chosen column is one candidate row. Its other columns are
                 // covered left to right and restored right to left, so every unlink is undone in
                 // exact reverse order.
-                for (NodoBase base5 = columna.getAbajo(); base5 != columna; base5 = base5.getAbajo()) 
+                for (NodoBase candidato = c.getAbajo(); candidato != c; candidato = candidato.getAbajo()) 
                 {
-                    this.solucion[profundidad] = base5;
-                    for (NodoBase base6 = base5.getDerecha(); base6 != base5; base6 = base6.getDerecha()) 
+                    this.solucion[profundidad] = candidato;
+                    for (NodoBase fila = candidato.getDerecha(); fila != candidato; fila = fila.getDerecha()) 
                     {
-                        lista.quitaColumna(((Nodo) base6).getColumna());
+                        this.quitaColumna(((Nodo) fila).getColumna());
                     }
-                    lista.soluciona(profundidad + 1);
+                    this.soluciona(profundidad + 1);
 
-                    for (NodoBase base7 = base5.getIzquierda(); base7 != base5; base7 = base7.getIzquierda()) 
+                    for (NodoBase fila = candidato.getIzquierda(); fila != candidato; fila = fila.getIzquierda()) 
                     {
-                        lista.restauraColumna(((Nodo) base7).getColumna());
+                        this.restauraColumna(((Nodo) fila).getColumna());
                     }
                 }
 
                 // The chosen column is restored only after all its rows have been tried, which
                 // returns the links to their state on entry.
-                lista.restauraColumna((Columna) columna);
+                this.restauraColumna(c);
             }
         }
 
@@ -175,11 +170,11 @@ namespace GalbeLor
         {
             int numberOfNodes = this.nodos.Length;
             Columna c = null;
-            for (NodoBase base3 = this.raiz.getDerecha(); base3 != this.raiz; base3 = base3.getDerecha()) 
+            for (NodoBase columna = this.raiz.getDerecha(); columna != this.raiz; columna = columna.getDerecha()) 
             {
-                if (((Columna) base3).getTamano() < numberOfNodes) 
+                if (((Columna) columna).getTamano() < numberOfNodes) 
                 {
-                    c = (Columna) base3;
+                    c = (Columna) columna;
                     numberOfNodes = c.getTamano();
                 }
             }
@@ -192,9 +187,9 @@ namespace GalbeLor
         /// </summary>
         private void restauraColumna(Columna columna)
         {
-            for (NodoBase base2 = columna.getArriba(); base2 != columna; base2 = base2.getArriba()) 
+            for (NodoBase arriba = columna.getArriba(); arriba != columna; arriba = arriba.getArriba()) 
             {
-                for (NodoBase izquierda = base2.getIzquierda(); izquierda != base2; izquierda = izquierda.getIzquierda()) 
+                for (NodoBase izquierda = arriba.getIzquierda(); izquierda != arriba; izquierda = izquierda.getIzquierda()) 
                 {
                     ((Nodo) izquierda).getColumna().setTamano(((Nodo) izquierda).getColumna().getTamano() + 1);
                     izquierda.getAbajo().setArriba(izquierda);
@@ -209,8 +204,7 @@ namespace GalbeLor
 
         public virtual void restauraColumna(int indiceColumna)
         {
-            Lista lista = this;
-            lista.restauraColumna(this.columnas[indiceColumna]);
+            this.restauraColumna(this.columnas[indiceColumna]);
         }
 
         /// <summary>
@@ -243,8 +237,7 @@ namespace GalbeLor
         /// </summary>
         public virtual void quitaColumna(int indiceColumna)
         {
-            Lista lista = this;
-            lista.quitaColumna(this.columnas[indiceColumna]);
+            this.quitaColumna(this.columnas[indiceColumna]);
         }
 
         [JavaThrownExceptions("1;java/lang/Exception;")]

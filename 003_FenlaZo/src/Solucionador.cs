@@ -40,7 +40,6 @@ namespace FenlaZo
 		/// </summary>
 		public Solucionador(Sudoku sudoku)
 		{
-			Solucionador enteEste = this;
 			this.depurar = false;
 			
 			this.depura("--- Constructor Solucionador ---");
@@ -61,7 +60,7 @@ namespace FenlaZo
 			offsetCasillaSudoku = offsetRegionSudoku + numeroCasillasRegionSudoku * numeroRegionesSudoku;
 			
 			
-			enteEste.inicializaLista();
+			this.inicializaLista();
 
 			long t2 = (new java.util.Date()).getTime();
 			this.depura("Instancia de Solucionador creada en " + (t2 - t1).ToString() + " ms.");

@@ -53,7 +53,6 @@ namespace FenlaZo
 		
 		public Sudoku(int numFil, int numCol, int numFilReg, int numColReg)
 		{
-			Sudoku enteEste = this;
 			this.depurar = false;
 			
 			this.depura("--- Constructor Sudoku " + numFil.ToString() + "x" + numCol.ToString() + " ---");
@@ -115,7 +114,6 @@ namespace FenlaZo
 
 		public virtual Problema generaProblema()
 		{
-			Sudoku enteEste = this;
 			long t1 = (new java.util.Date()).getTime();
 			Problema p = this.generador.genera();
 			long t2 = (new java.util.Date()).getTime();
@@ -124,7 +122,6 @@ namespace FenlaZo
 		}
 		private void  resuelveProblema()
 		{
-			Sudoku enteEste = this;
 			long t1 = (new java.util.Date()).getTime();
 			this.solucion = this.solucionador.resuelveProblema(this.problema);
 			long t2 = (new java.util.Date()).getTime();
@@ -171,12 +168,11 @@ namespace FenlaZo
 		/// </summary>
 		public virtual Solucion getSolucion()
 		{
-			Sudoku enteEste = this;
 			if (problema == null)
 				throw new java.lang.Exception("Todavía no se ha establecido el problema.");
 						
 			if (this.solucion == null)
-				enteEste.resuelveProblema();
+				this.resuelveProblema();
 			
 			return solucion;
 		}
