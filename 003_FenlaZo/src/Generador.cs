@@ -500,7 +500,6 @@ namespace FenlaZo
 		
 		private Columna buscaColumnaRandom()
 		{
-			Columna candidata;
 			// Picks a random column on every frecuenciaAleatorias-th call; the other calls use the
 			// shortest column. A frequency of 1 makes every choice random.
 			if ((contadorBusqueda++)%this.frecuenciaAleatorias != 0)
@@ -517,9 +516,7 @@ namespace FenlaZo
 			
 			if (temp == raiz)
 				temp = temp.getDerecha();
-			candidata = (Columna) temp;
-			
-			return candidata;
+			return (Columna) temp;
 		}
 		
 		/// <summary>
@@ -556,12 +553,12 @@ namespace FenlaZo
 		/// </summary>
 		private void  restauraColumna(Columna columna)
 		{
-			for (NodoBase abajoColumna = ((NodoBase) columna).getArriba();
-						!(abajoColumna == ((NodoBase) columna));
-						abajoColumna = abajoColumna.getArriba())
+			for (NodoBase arribaColumna = columna.getArriba();
+						!(arribaColumna == columna);
+						arribaColumna = arribaColumna.getArriba())
 			{
-				for (NodoBase filaNodo = abajoColumna.getIzquierda();
-							!(filaNodo == abajoColumna);
+				for (NodoBase filaNodo = arribaColumna.getIzquierda();
+							!(filaNodo == arribaColumna);
 							filaNodo = filaNodo.getIzquierda())
 				{
 					((Nodo)filaNodo).getColumna().setTamano((((Nodo)filaNodo).getColumna().getTamano() + 1));
@@ -571,8 +568,8 @@ namespace FenlaZo
 				}
 			}
 			
-			((NodoBase) columna).getDerecha().setIzquierda((NodoBase) columna);
-			((NodoBase) columna).getIzquierda().setDerecha((NodoBase) columna);
+			columna.getDerecha().setIzquierda(columna);
+			columna.getIzquierda().setDerecha(columna);
 			
 			cambios++;
 		}
@@ -588,12 +585,12 @@ namespace FenlaZo
 		/// </summary>
 		private void  quitaColumna(Columna columna)
 		{
-			((NodoBase) columna).getDerecha().setIzquierda(((NodoBase) columna).getIzquierda());
-			((NodoBase) columna).getIzquierda().setDerecha(((NodoBase) columna).getDerecha());
+			columna.getDerecha().setIzquierda(columna.getIzquierda());
+			columna.getIzquierda().setDerecha(columna.getDerecha());
 			
 			cambios++;
 			
-			for (NodoBase abajoColumna = ((NodoBase) columna).getAbajo();
+			for (NodoBase abajoColumna = columna.getAbajo();
 						!(abajoColumna == columna);
 						abajoColumna = abajoColumna.getAbajo())
 			{
