@@ -79,19 +79,19 @@ namespace FenlaZo
 			switch (numeroCasillas)
 			{
 				
-				case 16:  rangoPistas = TABLA_RANGOS[0];
+				case 16:  rangoPistas = TABLA_RANGOS[CUATRO_X_CUATRO];
 					break;
 				
-				case 36:  rangoPistas = TABLA_RANGOS[1];
+				case 36:  rangoPistas = TABLA_RANGOS[SEIS_X_SEIS];
 					break;
 
-				case 81:  rangoPistas = TABLA_RANGOS[2];
+				case 81:  rangoPistas = TABLA_RANGOS[NUEVE_X_NUEVE];
 					break;
 				
-				case 144:  rangoPistas = TABLA_RANGOS[3];
+				case 144:  rangoPistas = TABLA_RANGOS[DOCE_X_DOCE];
 					break;
 				
-				case 256:  rangoPistas = TABLA_RANGOS[4];
+				case 256:  rangoPistas = TABLA_RANGOS[DIECISEIS_X_DIECISEIS];
 					break;
 				
 					default:  throw new java.lang.Exception("El tamaño del sudoku no está permitido.");
