@@ -83,7 +83,7 @@ Public Class Form1
         Const tamanoTotal As Integer = 576
 
         Dim casillaTemp As FenlaZo_Casilla
-        Dim spinnerTemp As FenlaZo_TextBox
+        Dim textboxTemp As FenlaZo_TextBox
         Dim fila, columna, alto, numCifrasAlto As Integer
 
         ' Cells are sized to fill a fixed 576-pixel square: 64 px for 9x9, 48 for 12x12 and 36 for
@@ -94,9 +94,9 @@ Public Class Form1
 
         SuspendLayout()
         ' Primero quitamos de la lista, los objetos añadidos al form, y los liberamos.
-        For Each spinnerTemp In textboxes
-            Me.Controls.Remove(spinnerTemp)
-            spinnerTemp.Dispose()
+        For Each textboxTemp In textboxes
+            Me.Controls.Remove(textboxTemp)
+            textboxTemp.Dispose()
         Next
         textboxes.Clear()
 
@@ -105,14 +105,14 @@ Public Class Form1
         For fila = 0 To sudoku.numeroFilas - 1
             For columna = 0 To sudoku.numeroColumnas - 1
                 casillaTemp = sudoku(fila, columna)
-                spinnerTemp = New FenlaZo_TextBox(alto, numCifrasAlto, casillaTemp)
+                textboxTemp = New FenlaZo_TextBox(alto, numCifrasAlto, casillaTemp)
                 If casillaTemp.EsPista() Then
-                    spinnerTemp.EsEditable = False
-                    spinnerTemp.ForeColor = ColorPista
+                    textboxTemp.EsEditable = False
+                    textboxTemp.ForeColor = ColorPista
                 End If
-                spinnerTemp.Location = New Point(LadoMargenEnPixels + columna * alto, LadoMargenEnPixels + fila * alto)
-                textboxes.Add(spinnerTemp)
-                Me.Controls.Add(spinnerTemp)
+                textboxTemp.Location = New Point(LadoMargenEnPixels + columna * alto, LadoMargenEnPixels + fila * alto)
+                textboxes.Add(textboxTemp)
+                Me.Controls.Add(textboxTemp)
             Next
         Next
         ' This must run after the loop, because coloreaCasillas indexes into the refilled list.
@@ -198,9 +198,7 @@ Public Class Form1
             ' succeeds, so a failure leaves the board untouched.
             Dim s As New FenlaZo_Sudoku(dimensiones(ComboBox1.SelectedIndex())(0), dimensiones(ComboBox1.SelectedIndex())(1), dimensiones(ComboBox1.SelectedIndex())(2), dimensiones(ComboBox1.SelectedIndex())(3))
             ' The slider value is the number of clues requested.
-            Dim size As Integer = TrackBar1.Value()
-            Dim temp As Boolean = s.generaPuzzle(size)
-            If temp Then
+            If s.generaPuzzle(TrackBar1.Value()) Then
                 Me.sudoku = s
                 Dim p As Problema = sudoku.Problema
                 StatusBar1.Text = ComboBox1.SelectedItem() & " creado en " & p.getTiempoGeneracion() & " ms.; número de cambios: " & p.getCambios()
@@ -240,19 +238,18 @@ Public Class Form1
     Private Sub establecePistas()
         Dim tempTextbox As FenlaZo_TextBox
         Dim contador, fila, columna As Integer
-        ' This local shadows the hayPistas function inside this method. It stays True only when no
-        ' filled textbox already has the clue color.
-        Dim hayPistas As Boolean = True
+        ' Stays True only when no filled textbox already has the clue color.
+        Dim noHayPistas As Boolean = True
 
         For Each aux As FenlaZo_TextBox In textboxes
             If Not aux.Text() = "" And aux.ForeColor().Equals(ColorPista) Then
-                hayPistas = False
+                noHayPistas = False
                 Exit For
             End If
         Next
 
         ' When there are no clue-colored entries, every filled textbox becomes a clue.
-        If hayPistas Then
+        If noHayPistas Then
             For Each aux As FenlaZo_TextBox In textboxes
                 If Not aux.Text() = "" Then aux.ForeColor = ColorPista
             Next
@@ -523,15 +520,15 @@ Public Class Form1
         ' Puede que haya que cambiar esto, si se cambian las dimensiones.
         Select Case ComboBox1.SelectedIndex
             Case 0
-                indice = 0
+                indice = Sudoku.CUATRO_X_CUATRO
             Case 1, 2
-                indice = 1
+                indice = Sudoku.SEIS_X_SEIS
             Case 3
-                indice = 2
+                indice = Sudoku.NUEVE_X_NUEVE
             Case 4, 5
-                indice = 3
+                indice = Sudoku.DOCE_X_DOCE
             Case 6
-                indice = 4
+                indice = Sudoku.DIECISEIS_X_DIECISEIS
             Case Else
                 Throw New Exception("Tamaño del sudoku no permitido.")
         End Select
