@@ -56,11 +56,7 @@ Public Class FenlaZo_Region
   ''' Row first, then column, both counted from 0 inside the region.
   ''' </summary>
   Public Function getCasilla(ByVal fila As Integer, ByVal columna As Integer) As FenlaZo_Casilla
-    Dim nuevaCasilla_Sudoku As FenlaZo_Casilla
-    Dim nuevaFilaCasillas As FenlaZo_FilaCasillas
-    nuevaFilaCasillas = _filas(fila)
-    nuevaCasilla_Sudoku = nuevaFilaCasillas.getCasilla(columna)
-    Return (nuevaCasilla_Sudoku)
+    Return getFilaCasillas(fila).getCasilla(columna)
   End Function
   Public Function getFilaCasillas(ByVal indice As Integer) As FenlaZo_FilaCasillas
     Return (CType(_filas(indice), FenlaZo_FilaCasillas))

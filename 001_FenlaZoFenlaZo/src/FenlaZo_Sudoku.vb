@@ -109,20 +109,13 @@ Public Class FenlaZo_Sudoku : Inherits Sudoku
 #Region "Propiedades públicas"
   Default Public ReadOnly Property Casilla(ByVal fila As Integer, ByVal columna As Integer) As FenlaZo_Casilla
     Get
-      Dim nuevaCasilla_Sudoku As FenlaZo_Casilla
-      Dim nuevaFilaCasillas As FenlaZo_FilaCasillas
-      nuevaFilaCasillas = _filas(fila)
-      nuevaCasilla_Sudoku = nuevaFilaCasillas.getCasilla(columna)
-      Return (nuevaCasilla_Sudoku)
+      Return CType(_filas(fila), FenlaZo_FilaCasillas).getCasilla(columna)
     End Get
   End Property
   Public ReadOnly Property CasillaRegion(ByVal filaRegion As Integer, ByVal columnaRegion As Integer, ByVal filaCasilla As Integer, ByVal columnaCasilla As Integer) As FenlaZo_Casilla
     Get
-      Dim nuevaRegion As FenlaZo_Region
-      Dim nuevaFilaCasillas As FenlaZo_FilaCasillas
-      nuevaRegion = CType(_regiones.GetValue(filaRegion, columnaRegion), FenlaZo_Region)
-      nuevaFilaCasillas = nuevaRegion.getFilaCasillas(filaCasilla)
-      Return (nuevaFilaCasillas.getCasilla(columnaCasilla))
+      Dim region As FenlaZo_Region = CType(_regiones.GetValue(filaRegion, columnaRegion), FenlaZo_Region)
+      Return region.getFilaCasillas(filaCasilla).getCasilla(columnaCasilla)
     End Get
   End Property
 #End Region
