@@ -75,15 +75,15 @@ Public Class FenlaZo_Casilla
     Dim casillaObjeto As FenlaZo_Casilla
     casillaObjeto = CType(objeto, FenlaZo_Casilla)
     If Valor <> casillaObjeto.Valor Or getNumeroPosiblesValores <> casillaObjeto.getNumeroPosiblesValores Then Return False
-    Dim encontrado As Boolean
+    Dim noEncontrado As Boolean
     Dim posibleValor As Integer
     For i = 0 To getNumeroPosiblesValores() - 1
       posibleValor = Me.getPosibleValor(i)
-      encontrado = True
+      noEncontrado = True
       For j = 0 To getNumeroPosiblesValores() - 1
-        If (posibleValor = casillaObjeto.getPosibleValor(j)) Then encontrado = False : Exit For
+        If (posibleValor = casillaObjeto.getPosibleValor(j)) Then noEncontrado = False : Exit For
       Next
-      If (encontrado) Then Return False
+      If (noEncontrado) Then Return False
     Next
     Return True
   End Function
