@@ -46,7 +46,7 @@ Public Class CreadorPDF
 
             ' asociamos el escritor
             flujo = New FileStream(nombreArchivo, FileMode.Create)
-            Dim writer As PdfWriter = PdfWriter.GetInstance(documentoPdf, flujo)
+            PdfWriter.GetInstance(documentoPdf, flujo)
 
             'especificamos los meta-datos
             documentoPdf.AddTitle("FenlaZo")

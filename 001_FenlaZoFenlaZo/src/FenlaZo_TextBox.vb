@@ -79,16 +79,12 @@ Public Class FenlaZo_TextBox : Inherits TextBox
   ''' </summary>
   Public ReadOnly Property IntValue() As Integer
     Get
-      Dim number As Integer
-      number = Integer.Parse(Me.Text)
-      Return number
+      Return Integer.Parse(Me.Text)
     End Get
   End Property
   Public ReadOnly Property DecimalValue() As Decimal
     Get
-      Dim number As Decimal
-      number = Decimal.Parse(Me.Text)
-      Return number
+      Return Decimal.Parse(Me.Text)
     End Get
   End Property
 #End Region
